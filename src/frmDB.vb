@@ -28,7 +28,7 @@ Partial Public Class frmDB
         If vRetVal = vbNo Then
             Exit Sub
         End If
-        Cursor.ShowWaitCursor(True)
+        ShowWaitCursor(True)
         'This option doesn't delete the
         'database file, resuses it
         If cbxDB_Keep.Checked = False Then
@@ -48,7 +48,7 @@ Partial Public Class frmDB
         'We are rebuilding the database, purge table
         dsBook.Clear()
 
-        Cursor.ShowWaitCursor(False)
+        ShowWaitCursor(False)
         vRetVal = MsgBox("Database has been purged.", MsgBoxStyle.OkOnly, gvMsgHeader)
     End Sub
 

@@ -36,7 +36,7 @@ Public Class frmGen
 
         Call DrawView()
 
-        Call Cursor.ShowWaitCursor(False)
+        Call ShowWaitCursor(False)
         Call PopulateCombo()
 
     End Sub
@@ -496,5 +496,49 @@ Public Class frmGen
 
         pnlGfx.Refresh()
 
+    End Sub
+    ''' <summary>
+    ''' Report fields of the main data. gvType 0 is text, 2 money, 4 a whole number and 5 a lookup read
+    ''' through table t&lt;Field&gt; and column i&lt;Field&gt;Id.
+    ''' </summary>
+    Private Sub pChartMain()
+        gvDBTable = "tRecords"
+        gvFieldCnt = 0
+        pChartField("Title", 0)
+        pChartField("Author", 0)
+        pChartField("Publisher", 0)
+        pChartField("Type", 5)
+        pChartField("Category", 5)
+        pChartField("Rate", 5)
+        pChartField("ISBN", 0)
+        pChartField("Edition", 0)
+        pChartField("Issue", 0)
+        pChartField("Volume", 0)
+        pChartField("Cost", 2)
+        pChartField("Value", 2)
+        pChartField("Published", 4)
+        pChartField("Pages", 4)
+        pChartField("Location", 0)
+        pChartField("Search", 0)
+        pChartField("Remarks", 0)
+    End Sub
+
+    ''' <summary>
+    ''' Report fields of the loan history, the returned loans.
+    ''' </summary>
+    Private Sub pChartLoan()
+        gvDBTable = "tLoanHistory"
+        gvFieldCnt = 0
+        pChartField("Title", 0)
+        pChartField("Owner", 0)
+        pChartField("ToWhom", 0)
+        pChartField("LoanDays", 4)
+    End Sub
+
+    Private Sub pChartField(ByVal MyField As String, ByVal MyType As Int16)
+        gvFieldCnt = gvFieldCnt + 1
+        gvField(gvFieldCnt) = MyField
+        gvLabel(gvFieldCnt) = MyField
+        gvType(gvFieldCnt) = MyType
     End Sub
 End Class

@@ -560,7 +560,7 @@ Partial Public Class frmMain
 
         sSearch = sSearch & " Order by " & sField
 
-        Cursor.ShowWaitCursor(True)
+        ShowWaitCursor(True)
 
         If fSearchDB(sSearch) = False Then
             sSearch = "No records found."
@@ -571,7 +571,7 @@ Partial Public Class frmMain
             cboEnquire_Type.SelectedIndex = 0
         End If
 
-        Cursor.ShowWaitCursor(False)
+        ShowWaitCursor(False)
 
         ' The menu is disabled after a search. It is enabled again only when the first search text
         ' box gets the focus.
@@ -651,7 +651,7 @@ Partial Public Class frmMain
 
         Catch e As SqlCeException
 
-            Cursor.ShowWaitCursor(False)
+            ShowWaitCursor(False)
 
             ' The message from the database engine is shown to the user as it is.
             sText = e.Message
@@ -660,7 +660,7 @@ Partial Public Class frmMain
 
         Catch e As Exception
 
-            Cursor.ShowWaitCursor(False)
+            ShowWaitCursor(False)
 
             sText = e.Message
 
