@@ -96,7 +96,7 @@ Partial Public Class frmMain
         ' the click does nothing.
         Try
             'Confirm a selection on the datagrid has occured
-            If dgdLoan.CurrentRowIndex > -1 And dgdLoan(dgdLoan.CurrentRowIndex, 0) <> "" Then
+            If dgdLoan.CurrentRowIndex > -1 And dgdLoan(dgdLoan.CurrentRowIndex, 0).ToString() <> "" Then
                 'Valid Selection has been made
                 lPopulateFields()
             End If
@@ -131,7 +131,7 @@ Partial Public Class frmMain
         ' first cell.
         Try
             'Confirm we have a grid of something
-            If dgdLoan.CurrentRowIndex > -1 And dgdLoan(dgdLoan.CurrentRowIndex, 0) <> "" Then
+            If dgdLoan.CurrentRowIndex > -1 And dgdLoan(dgdLoan.CurrentRowIndex, 0).ToString() <> "" Then
                 'Datagrid has records to export
                 gpDbLoanExport(0)
             Else

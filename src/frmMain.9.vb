@@ -127,7 +127,7 @@ Partial Public Class frmMain
         ' Style 4 shows Yes and No buttons. Only Yes deletes.
         If MsgBox("Ok to delete this record?", 4, gvMsgHeader) = MsgBoxResult.Yes Then
             ' lvRow is -1 when no grid row is selected or the selected row is blank.
-            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0) = "" Then
+            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0).ToString() = "" Then
                 lvRow = dgdEnquire.CurrentRowIndex
             Else
                 lvRow = -1
@@ -337,7 +337,7 @@ Partial Public Class frmMain
     Private Sub btnEnquire_Export_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEnquire_Export.Click
         Try
             ' This passes 0, while the single-record export passes a record id from column 18.
-            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0) = "" Then  'If there are no records or no row is selected then exit
+            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0).ToString() = "" Then  'If there are no records or no row is selected then exit
                 gpDbExport(0)
             Else
                 MsgBox("No records to export.", 0, gvMsgHeader)
@@ -350,7 +350,7 @@ Partial Public Class frmMain
     'View selected message
     Private Sub dgdEnquire_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgdEnquire.Click
         Try
-            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0) = "" Then  'If there are no records or no row is selected then exit
+            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0).ToString() = "" Then  'If there are no records or no row is selected then exit
                 ' Edit and Delete use gvRecordId, which is set from the grid here.
                 gvRecordId = dgdEnquire(dgdEnquire.CurrentRowIndex, 18)
                 PopulateView(gvRecordId)    '<-Populate
@@ -362,7 +362,7 @@ Partial Public Class frmMain
     'Export the selected message 
     Private Sub ButtonView_Export_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnView_Export.Click, mitPop_Export.Click
         Try
-            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0) = "" Then
+            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0).ToString() = "" Then
                 'Export current record
                 gpDbExport(dgdEnquire(dgdEnquire.CurrentRowIndex, 18))
             Else

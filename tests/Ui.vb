@@ -90,11 +90,12 @@ Public Module Ui
                 ElseIf form.GetType().Name = "DialogForm" Then
                     Dim dialog As Object = Field(form, "owner")
                     Dim path As String = NextAnswer("")
+                    ' Posted, so that a box the dialog opens in turn (overwrite?) is answered too
                     If path = "" Then
-                        Invoke(dialog, "OnClickCancelButton", Nothing, EventArgs.Empty)
+                        form.BeginInvoke(Sub() Invoke(dialog, "OnClickCancelButton", Nothing, EventArgs.Empty))
                     Else
                         CType(Field(dialog, "fileNameComboBox"), ComboBox).Text = path
-                        Invoke(dialog, "OnClickOpenSaveButton", Nothing, EventArgs.Empty)
+                        form.BeginInvoke(Sub() Invoke(dialog, "OnClickOpenSaveButton", Nothing, EventArgs.Empty))
                     End If
                 ElseIf form.GetType() Is GetType(Form) Then
                     Messages.Add(form.Controls.OfType(Of Label)().First().Text)
