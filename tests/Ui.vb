@@ -53,7 +53,7 @@ Public Module Ui
         Return If(Answers.Count > 0, Answers.Dequeue(), fallback)
     End Function
 
-    Private Function Field(ByVal target As Object, ByVal name As String) As Object
+    Public Function Field(ByVal target As Object, ByVal name As String) As Object
         Dim kind As Type = target.GetType()
         Do
             Dim info As FieldInfo = kind.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
