@@ -110,7 +110,7 @@ Public Class Chart
                 e.Graphics.DrawLine(mypen, AxisOriginX, AxisOriginY, 30, 170 - Y1)
             End If
 
-            For i = 2 To 9
+            For i = 2 To 10
                 If gvReport1(1, i) Then
                     ' A zero value is skipped without updating Y1, so the next segment starts at
                     ' column i-1 at the last nonzero height.
@@ -129,7 +129,7 @@ Public Class Chart
                 e.Graphics.DrawLine(mypen2, AxisOriginX, AxisOriginY, 30, 170 - Y2)
             End If
 
-            For i = 2 To 9
+            For i = 2 To 10
                 If gvReport1(2, i) Then
                     LastOne = Y2
                     Y2 = gvReport1(2, i) * 161 / MaxScale
