@@ -37,8 +37,8 @@ Module functions
                     NewPosition = NewPosition + DelimeterLength
                 End If
             Next iString
-            sCopyString = CopyString.Substring( _
-                (NewPosition - DelimeterLength) - 1)
+            ' BeginStripPos is where the wanted piece starts, just past its leading delimiter.
+            sCopyString = CopyString.Substring(BeginStripPos - 1)
             fGetPiece = Left(sCopyString, _
                 InStr(sCopyString, Delimeter) - 1)
         End If

@@ -141,7 +141,8 @@ Public Class Setting
         Dim FilePath As String
         Dim MyChar As String
 
-        ' Skips the last four characters, taken as ".sdf", then scans back to the last backslash.
+        ' Skips the last four characters, taken as ".sdf", then scans back to the last backslash, or
+        ' the platform's separator.
         ' For "\My Documents\books.sdf" (23 characters) the scan starts at 19 and stops at 14,
         ' giving "\My Documents\" and "books.sdf".
         SearchPos = Len(MyPath) - 4  '.sdf
@@ -151,7 +152,7 @@ Public Class Setting
             ' characters is never found.
             While Not IsFound And SearchPos > 0
                 MyChar = Mid(MyPath, SearchPos, 1)
-                If MyChar = "\" Then
+                If MyChar = "\" Or MyChar = System.IO.Path.DirectorySeparatorChar Then
                     IsFound = True
                     FilePath = Mid(MyPath, 1, SearchPos)
                     FileName = Mid(MyPath, SearchPos + 1, Len(MyPath))

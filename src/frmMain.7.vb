@@ -242,11 +242,12 @@ Partial Public Class frmMain
                     lblAbout.Text = "Version (" & gvVersionNo & ")"
                 Else
                     MsgBox("Incorrect registration code", MsgBoxStyle.OkOnly, gvMsgHeader)
-                    ' A wrong code closes the main form, as does declining to register.
-                    Me.Close()
+                    ' A wrong code closes the main form, as does declining to register. The close is
+                    ' posted, to run once the form has finished loading.
+                    Me.BeginInvoke(New MethodInvoker(AddressOf Close))
                 End If
             Else
-                Me.Close()
+                Me.BeginInvoke(New MethodInvoker(AddressOf Close))
             End If
         ElseIf gvDemoTimeLeft < gvDemoTimeLimit And gvDemoVersion = True Then
             ' Remaining days are the limit minus the elapsed days. With a limit of 30 and 27 days
