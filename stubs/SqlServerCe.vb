@@ -40,11 +40,9 @@ Namespace System.Data.SqlServerCe
 
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
-
     End Class
 
     Public Class SqlCeConnection
-        Implements IDisposable
 
         Friend ReadOnly Inner As SqliteConnection
         Private ReadOnly path As String
@@ -80,15 +78,9 @@ Namespace System.Data.SqlServerCe
         Friend Sub Track(ByVal reader As SqliteDataReader)
             readers.Add(reader)
         End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
-        End Sub
-
     End Class
 
     Public Class SqlCeCommand
-        Implements IDisposable
 
         Public Property CommandText As String
         Public Property Connection As SqlCeConnection
@@ -145,10 +137,6 @@ Namespace System.Data.SqlServerCe
             sql = Regex.Replace(sql, "\bint\s+Identity\s*\(\s*1\s*,\s*1\s*\)\s+Primary\s+Key", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
             Return Regex.Replace(sql, "\bnvarchar\s*\(\s*\d+\s*\)", "$0 COLLATE NOCASE", RegexOptions.IgnoreCase)
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
-
     End Class
 
     Public Class SqlCeParameter
@@ -163,7 +151,6 @@ Namespace System.Data.SqlServerCe
         Public Sub New(ByVal name As String, ByVal type As SqlDbType, ByVal size As Integer)
             ParameterName = name
         End Sub
-
     End Class
 
     Public Class SqlCeParameterCollection
@@ -177,11 +164,9 @@ Namespace System.Data.SqlServerCe
                 Throw New IndexOutOfRangeException("No parameter named " & name & ".")
             End Get
         End Property
-
     End Class
 
     Public Class SqlCeDataReader
-        Implements IDisposable
 
         Friend ReadOnly Inner As SqliteDataReader
 
@@ -206,15 +191,9 @@ Namespace System.Data.SqlServerCe
                 Return Inner(name)
             End Get
         End Property
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Inner.Close()
-        End Sub
-
     End Class
 
     Public Class SqlCeDataAdapter
-        Implements IDisposable
 
         Public Property SelectCommand As SqlCeCommand
 
@@ -254,10 +233,6 @@ Namespace System.Data.SqlServerCe
                 If wasClosed Then connection.Close()
             End Try
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
-
     End Class
 
     Public Class SqlCeException
@@ -269,7 +244,6 @@ Namespace System.Data.SqlServerCe
             MyBase.New(message)
             Me.NativeError = nativeError
         End Sub
-
     End Class
 
 End Namespace
