@@ -150,6 +150,7 @@ Partial Class frmGen
         Me.tbrGen.Buttons.Add(Me.tbrList)
         Me.tbrGen.Buttons.Add(Me.tbrchart)
         Me.tbrGen.ImageList = Me.ImageList1
+        Me.tbrGen.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.tbrcal.ImageIndex = 3
         Me.tbrList.ImageIndex = 2
         Me.tbrchart.ImageIndex = 1
@@ -197,6 +198,7 @@ Partial Class frmGen
         Me.Controls.Add(Me.pnlGfx)
         Me.Controls.Add(Me.pnlList)
         Me.Controls.Add(Me.tbrGen)
+        Me.ClientSize = New System.Drawing.Size(240, 301)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Text = "Selnorex Books"

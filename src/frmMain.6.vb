@@ -294,6 +294,7 @@ Partial Public Class frmMain
         Me.btnEnquire_Type.Location = New System.Drawing.Point(200, 8)
         Me.btnEnquire_Type.Size = New System.Drawing.Size(32, 20)
         Me.btnEnquire_Type.Text = "GO"
+        Me.dgdEnquire.AllowSorting = False
         Me.dgdEnquire.ContextMenu = Me.cmuMain
         Me.dgdEnquire.Location = New System.Drawing.Point(0, 32)
         Me.dgdEnquire.Size = New System.Drawing.Size(240, 184)
@@ -798,6 +799,7 @@ Partial Public Class frmMain
         Me.tbrMain.Buttons.Add(Me.tbbreport)
         Me.tbrMain.Buttons.Add(Me.tbbNext2)
         Me.tbrMain.ImageList = Me.ImageList1
+        Me.tbrMain.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.tbbSearch.ImageIndex = 0
         Me.tbbEnquire.ImageIndex = 2
         Me.tbbView.ImageIndex = 1
@@ -960,6 +962,7 @@ Partial Public Class frmMain
         Me.Controls.Add(Me.pnlPost)
         Me.Controls.Add(Me.pnlSearch)
         Me.Controls.Add(Me.tbrMain)
+        Me.ClientSize = New System.Drawing.Size(248, 300)
         Me.Menu = Me.mmuMain
         Me.Text = "Selnorex Books"
 

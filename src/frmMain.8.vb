@@ -43,7 +43,7 @@ Partial Public Class frmMain
 
         'Check if duplicate when leaving textbox
 
-        If gvInputMode <> "Browse" And txtMaint.Text <> "" And btnMaint_Cancel.Focused = False Then
+        If gvInputMode <> "Browse" And txtMaint.Text <> "" And btnMaint_Cancel.ContainsFocus = False Then
             ' fCheckRecord returning False keeps the user in the box until the text changes or
             ' Cancel is used.
             If fCheckRecord(gvInputTable, gvInputIdField, txtMaint.Text, gvInputTextField, gvCurrentId) = False Then

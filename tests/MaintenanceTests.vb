@@ -90,4 +90,25 @@ Public Class MaintenanceTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub CancelIsReachedFromADuplicateDescription()
+        Ui.Run(Sub()
+                   Dim main As renrevik.frmMain = StartProgram()
+                   Tool(main, main.tbbNext)
+                   Tool(main, main.tbbMaint)
+                   main.cboMaint.SelectedItem = "Category"
+                   Click(main.btnMaint_Insert)
+                   main.txtMaint.Text = "fiction"
+                   main.txtMaint.Focus()
+                   Messages.Clear()
+                   main.btnMaint_Cancel.Focus()
+                   Application.DoEvents()
+                   Assert.Empty(Messages)
+                   Click(main.btnMaint_Cancel)
+                   Assert.True(main.btnMaint_Insert.Enabled)
+                   Assert.True(main.txtMaint.ReadOnly)
+                   Assert.Equal(1L, CLng(Sql("Select Count(*) from tCategory Where iDescription='Fiction'")))
+               End Sub)
+    End Sub
+
 End Class

@@ -237,6 +237,27 @@ Public Class RecordTests
     End Sub
 
     <Fact>
+    Public Sub DeleteAfterAHeaderClickRemovesTheChosenRow()
+        Ui.Run(Sub()
+                   Dim main As renrevik.frmMain = StartWithBooks()
+                   Search(main, "Title", "contains", "a", "Pages")
+                   Tool(main, main.tbbEnquire)
+                   Dim cell As Drawing.Rectangle = main.dgdEnquire.GetCellBounds(0, 0)
+                   Dim header As New MouseEventArgs(MouseButtons.Left, 1, cell.Left + 5, cell.Top - 5, 0)
+                   Assert.Equal(DataGrid.HitTestType.ColumnHeader, main.dgdEnquire.HitTest(header.X, header.Y).Type)
+                   Invoke(main.dgdEnquire, "OnMouseDown", header)
+                   Invoke(main.dgdEnquire, "OnMouseUp", header)
+                   main.dgdEnquire.CurrentRowIndex = 0
+                   Click(main.dgdEnquire)
+                   Dim chosen As String = main.txtDetails_Title.Text
+                   Click(main.mitPop_Delete)
+                   Assert.Equal(0L, CLng(Sql("Select Count(*) from tRecords Where iTitle='" & chosen & "'")))
+                   Assert.DoesNotContain(chosen, GridTitles(main))
+                   Assert.Equal(2, GridTitles(main).Count)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PostingsRefuseMissingDetails()
         Ui.Run(Sub()
                    Dim main As renrevik.frmMain = StartProgram()

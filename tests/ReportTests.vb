@@ -44,6 +44,7 @@ Public Class ReportTests
                    Dim main As renrevik.frmMain = RecordTests.StartWithBooks()
                    RecordTests.AddRecord(main, "Persuasion", "Austen", "Paperback", "Fiction", "Good", "8", "249", "1817")
                    Dim gen As renrevik.frmGen = OpenGenerator(main)
+                   Assert.True(ToolbarClear(gen, gen.tbrGen))
                    Assert.True(gen.rbtMain.Checked)
                    Assert.Equal({"<Select Calculation>", "Count", "Sum", "Max", "Min", "Avg"}, gen.cboGen_Cal1.Items.Cast(Of String)())
                    gen.cboGen_Cal1.SelectedItem = "Count"

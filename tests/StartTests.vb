@@ -17,6 +17,7 @@ Public Class StartTests
                    Assert.Equal(19, main.dgdEnquire.TableStyles("tRecords").GridColumnStyles.Count)
                    Assert.Equal(6, main.dgdLoan.TableStyles("tLoan").GridColumnStyles.Count)
                    Assert.Equal(0, main.Controls.GetChildIndex(main.pnlAbout))
+                   Assert.True(ToolbarClear(main, main.tbrMain))
                    Assert.StartsWith("Trial Version (", main.lblAbout.Text)
                    Assert.True(main.btn_Registration.Visible)
                    main.Close()

@@ -150,6 +150,14 @@ Public Module Ui
     End Sub
 
     ''' <summary>
+    ''' Whether a form's toolbar lies whole in its client area and clear of the form's other controls.
+    ''' </summary>
+    Public Function ToolbarClear(ByVal form As Form, ByVal bar As ToolBar) As Boolean
+        Return form.ClientRectangle.Contains(bar.Bounds) AndAlso
+            form.Controls.Cast(Of Control)().All(Function(c) c Is bar OrElse Not c.Bounds.IntersectsWith(bar.Bounds))
+    End Function
+
+    ''' <summary>
     ''' Runs one SQL statement on the program's current database.
     ''' </summary>
     Public Function Sql(ByVal text As String) As Object
