@@ -133,6 +133,7 @@ Partial Public Class frmMain
                 pLoadDBMaintenance("tType", lbxMaint, cboDetails_Type)
         End Select
 
+        gvInputMode = "Browse"
         MaintButtonBrowse()
 
     End Sub
@@ -373,7 +374,7 @@ Partial Public Class frmMain
         ' Earlier results are cleared first, so a search with no hits leaves an empty grid.
         dsBook.Clear()
         cboEnquire_Type.SelectedIndex = 0
-        lblSearch_Found.Text = ""
+        lblSearch_Found.Text = "0"
 
         'Build search string
         'strip out text not needed for table searched

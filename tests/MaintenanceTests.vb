@@ -26,6 +26,11 @@ Public Class MaintenanceTests
                    Click(main.btnMaint_Update)
                    Assert.Contains("Poetry", Listed(main))
                    Assert.Contains("Poetry", main.cboDetails_Category.Items.Cast(Of String)())
+                   ' Update returns to browse: leaving the box on an entry of the list asks nothing
+                   Messages.Clear()
+                   main.lbxMaint.SelectedItem = "Biography"
+                   Leave(main)
+                   Assert.Empty(Messages)
 
                    main.lbxMaint.SelectedItem = "Poetry"
                    Click(main.btnMaint_Edit)

@@ -75,6 +75,22 @@ Public Class RecordTests
     End Sub
 
     <Fact>
+    Public Sub SearchTheSqlRejectsFindsNone()
+        Ui.Run(Sub()
+                   Dim main As renrevik.frmMain = StartWithBooks()
+                   Search(main, "Cost", "greater", "1,000")
+                   Assert.Equal({"Unable to complete search." & vbCr & "Check search parameters.", "No records found."}, Messages)
+                   Assert.Equal("0", main.lblSearch_Found.Text)
+                   ' The found count leads View and the loan screen, which find no row to show
+                   Tool(main, main.tbbView)
+                   Click(main.btnView_Next)
+                   Assert.Equal("", main.txtDetails_Title.Text)
+                   Click(main.mitLoan_Postings)
+                   Assert.Equal("", main.txtLoan_Title.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SearchRefusesIncompleteCriteria()
         Ui.Run(Sub()
                    Dim main As renrevik.frmMain = StartProgram()
