@@ -89,6 +89,7 @@ Partial Class frmGen
         Me.cboGen_Cal2.Items.Add("Avg")
         Me.cboGen_Cal2.Location = New System.Drawing.Point(80, 97)
         Me.cboGen_Cal2.Size = New System.Drawing.Size(152, 21)
+        Me.cboGen_Cal2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Label8.Location = New System.Drawing.Point(8, 99)
         Me.Label8.Size = New System.Drawing.Size(96, 20)
         Me.Label8.Text = "Calculation"
@@ -96,10 +97,13 @@ Partial Class frmGen
         Me.btnGenerate.Text = "Generate"
         Me.cboGen_Grp.Location = New System.Drawing.Point(80, 148)
         Me.cboGen_Grp.Size = New System.Drawing.Size(152, 21)
+        Me.cboGen_Grp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboGen_Ser2.Location = New System.Drawing.Point(80, 120)
         Me.cboGen_Ser2.Size = New System.Drawing.Size(152, 21)
+        Me.cboGen_Ser2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboGen_Ser1.Location = New System.Drawing.Point(80, 69)
         Me.cboGen_Ser1.Size = New System.Drawing.Size(152, 21)
+        Me.cboGen_Ser1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboGen_Cal1.Items.Add("<Select Calculation>")
         Me.cboGen_Cal1.Items.Add("Count")
         Me.cboGen_Cal1.Items.Add("Sum")
@@ -108,6 +112,7 @@ Partial Class frmGen
         Me.cboGen_Cal1.Items.Add("Avg")
         Me.cboGen_Cal1.Location = New System.Drawing.Point(80, 46)
         Me.cboGen_Cal1.Size = New System.Drawing.Size(152, 21)
+        Me.cboGen_Cal1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Label4.Location = New System.Drawing.Point(8, 48)
         Me.Label4.Size = New System.Drawing.Size(96, 20)
         Me.Label4.Text = "Calculation"

@@ -137,6 +137,7 @@ Partial Public Class frmImport
         Me.cboInOut_Seperator.Items.Add("|")
         Me.cboInOut_Seperator.Location = New System.Drawing.Point(128, 197)
         Me.cboInOut_Seperator.Size = New System.Drawing.Size(100, 21)
+        Me.cboInOut_Seperator.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'cbxInOut_Remarks
         '

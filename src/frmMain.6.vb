@@ -318,6 +318,7 @@ Partial Public Class frmMain
         Me.cboEnquire_Type.Items.Add("List ALL Records")
         Me.cboEnquire_Type.Location = New System.Drawing.Point(8, 8)
         Me.cboEnquire_Type.Size = New System.Drawing.Size(192, 21)
+        Me.cboEnquire_Type.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.PictureBox3.Image = CType(resources.GetObject("PictureBox3.Image"), System.Drawing.Image)
         Me.PictureBox3.Location = New System.Drawing.Point(0, 227)
         Me.PictureBox3.Size = New System.Drawing.Size(240, 44)
@@ -377,6 +378,7 @@ Partial Public Class frmMain
         Me.pnlDetails_Main.Size = New System.Drawing.Size(240, 210)
         Me.cboDetails_Rate.Location = New System.Drawing.Point(64, 121)
         Me.cboDetails_Rate.Size = New System.Drawing.Size(160, 21)
+        Me.cboDetails_Rate.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Label16.Location = New System.Drawing.Point(8, 125)
         Me.Label16.Size = New System.Drawing.Size(50, 20)
         Me.Label16.Text = "Rating"
@@ -388,8 +390,10 @@ Partial Public Class frmMain
         Me.Label14.Text = "Type"
         Me.cboDetails_Category.Location = New System.Drawing.Point(64, 100)
         Me.cboDetails_Category.Size = New System.Drawing.Size(160, 21)
+        Me.cboDetails_Category.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboDetails_Type.Location = New System.Drawing.Point(64, 79)
         Me.cboDetails_Type.Size = New System.Drawing.Size(160, 21)
+        Me.cboDetails_Type.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Label13.Location = New System.Drawing.Point(8, 61)
         Me.Label13.Size = New System.Drawing.Size(53, 20)
         Me.Label13.Text = "Publisher"
@@ -579,6 +583,7 @@ Partial Public Class frmMain
         Me.cboMaint.Items.Add("Rating")
         Me.cboMaint.Location = New System.Drawing.Point(8, 4)
         Me.cboMaint.Size = New System.Drawing.Size(224, 21)
+        Me.cboMaint.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.txtMaint.Location = New System.Drawing.Point(8, 27)
         Me.txtMaint.MaxLength = 30
         Me.txtMaint.Size = New System.Drawing.Size(224, 20)
@@ -624,6 +629,7 @@ Partial Public Class frmMain
         Me.cboSearch_Order.Items.Add("Volume")
         Me.cboSearch_Order.Location = New System.Drawing.Point(8, 164)
         Me.cboSearch_Order.Size = New System.Drawing.Size(152, 21)
+        Me.cboSearch_Order.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.btnSearch_Cancel.Location = New System.Drawing.Point(167, 171)
         Me.btnSearch_Cancel.Size = New System.Drawing.Size(64, 19)
         Me.btnSearch_Cancel.Text = "Clear"
@@ -650,6 +656,7 @@ Partial Public Class frmMain
         Me.cboSearch_Type3.Items.Add("not like")
         Me.cboSearch_Type3.Location = New System.Drawing.Point(160, 110)
         Me.cboSearch_Type3.Size = New System.Drawing.Size(72, 21)
+        Me.cboSearch_Type3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboSearch_Fields3.Items.Add("<Search Field>")
         Me.cboSearch_Fields3.Items.Add("Author")
         Me.cboSearch_Fields3.Items.Add("Category")
@@ -670,6 +677,7 @@ Partial Public Class frmMain
         Me.cboSearch_Fields3.Items.Add("Volume")
         Me.cboSearch_Fields3.Location = New System.Drawing.Point(8, 110)
         Me.cboSearch_Fields3.Size = New System.Drawing.Size(152, 21)
+        Me.cboSearch_Fields3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.txtSearch_Text2.BackColor = System.Drawing.Color.White
         Me.txtSearch_Text2.Location = New System.Drawing.Point(8, 78)
         Me.txtSearch_Text2.MaxLength = 50
@@ -684,6 +692,7 @@ Partial Public Class frmMain
         Me.cboSearch_Type2.Items.Add("not like")
         Me.cboSearch_Type2.Location = New System.Drawing.Point(160, 56)
         Me.cboSearch_Type2.Size = New System.Drawing.Size(72, 21)
+        Me.cboSearch_Type2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboSearch_Fields2.Items.Add("<Search Field>")
         Me.cboSearch_Fields2.Items.Add("Author")
         Me.cboSearch_Fields2.Items.Add("Category")
@@ -704,6 +713,7 @@ Partial Public Class frmMain
         Me.cboSearch_Fields2.Items.Add("Volume")
         Me.cboSearch_Fields2.Location = New System.Drawing.Point(8, 56)
         Me.cboSearch_Fields2.Size = New System.Drawing.Size(152, 21)
+        Me.cboSearch_Fields2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.txtSearch_Text1.BackColor = System.Drawing.Color.White
         Me.txtSearch_Text1.Location = New System.Drawing.Point(8, 24)
         Me.txtSearch_Text1.MaxLength = 50
@@ -718,6 +728,7 @@ Partial Public Class frmMain
         Me.cboSearch_Type1.Items.Add("not like")
         Me.cboSearch_Type1.Location = New System.Drawing.Point(160, 2)
         Me.cboSearch_Type1.Size = New System.Drawing.Size(72, 21)
+        Me.cboSearch_Type1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboSearch_Fields1.Items.Add("<Search Field>")
         Me.cboSearch_Fields1.Items.Add("Author")
         Me.cboSearch_Fields1.Items.Add("Category")
@@ -738,6 +749,7 @@ Partial Public Class frmMain
         Me.cboSearch_Fields1.Items.Add("Volume")
         Me.cboSearch_Fields1.Location = New System.Drawing.Point(8, 2)
         Me.cboSearch_Fields1.Size = New System.Drawing.Size(152, 21)
+        Me.cboSearch_Fields1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.PictureBox1.Image = CType(resources.GetObject("PictureBox1.Image"), System.Drawing.Image)
         Me.PictureBox1.Location = New System.Drawing.Point(0, 227)
         Me.PictureBox1.Size = New System.Drawing.Size(240, 44)
@@ -842,6 +854,7 @@ Partial Public Class frmMain
         Me.cboLoan_Sort.Items.Add("Record Id")
         Me.cboLoan_Sort.Location = New System.Drawing.Point(56, 196)
         Me.cboLoan_Sort.Size = New System.Drawing.Size(100, 21)
+        Me.cboLoan_Sort.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.bntGrid_Export.Location = New System.Drawing.Point(144, 152)
         Me.bntGrid_Export.Size = New System.Drawing.Size(96, 20)
         Me.bntGrid_Export.Text = "Export to File"

@@ -155,4 +155,22 @@ Public Class ReportTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ChoicesAreListsThatTakeNoTypedText()
+        Ui.Run(Sub()
+                   Dim main As renrevik.frmMain = RecordTests.StartWithBooks()
+                   Dim gen As renrevik.frmGen = OpenGenerator(main)
+                   gen.cboGen_Cal1.SelectedItem = "Count"
+                   gen.cboGen_Ser1.SelectedItem = "Title"
+                   gen.cboGen_Grp.SelectedItem = "Title"
+                   For Each box As ComboBox In {gen.cboGen_Cal1, gen.cboGen_Ser1, gen.cboGen_Grp}
+                       box.Text = "Titl"
+                   Next
+                   Assert.Equal({"Count", "Title", "Title"}, {gen.cboGen_Cal1.Text, gen.cboGen_Ser1.Text, gen.cboGen_Grp.Text})
+                   Messages.Clear()
+                   Click(gen.btnGenerate)
+                   Assert.Equal({"Report generated successfully!"}, Messages)
+               End Sub)
+    End Sub
+
 End Class
