@@ -50,6 +50,12 @@ Public Class Chart
             e.Graphics.DrawLine(mypen2, 21, 90, 230, 90)
             e.Graphics.DrawLine(mypen2, 21, 130, 230, 130)
         End If
+
+        mybrush.Dispose()
+        mybrush2.Dispose()
+        mypen.Dispose()
+        mypen2.Dispose()
+        myfont.Dispose()
     End Sub
 
     Public Shared Sub XYKey(ByVal e As System.Windows.Forms.PaintEventArgs, ByVal MyShow1 As Boolean, ByVal MyShow2 As Boolean)
@@ -82,6 +88,7 @@ Public Class Chart
         mybrush2.Dispose()
         mybrush3.Dispose()
         mypen.Dispose()
+        myfont.Dispose()
     End Sub
 
     ''' <summary>
@@ -101,6 +108,8 @@ Public Class Chart
         Dim LastOne As Long
         Dim MaxScale As Long = 0
         MaxScale = GetMaxScale(MyShow1, MyShow2)
+        ' With no value above 0 the scale is 0; 1 keeps the division finite.
+        If MaxScale = 0 Then MaxScale = 1
 
         If MyShow1 Then
             If gvReport1(1, 1) Then
@@ -177,6 +186,7 @@ Public Class Chart
         Dim Y2 As Long
         Dim MaxScale As Long = 0
         MaxScale = GetMaxScale(MyShow1, MyShow2)
+        If MaxScale = 0 Then MaxScale = 1
 
         ' The series 2 bar is drawn first, 5 px to the right, so the series 1 bar overlaps it.
         ' Each fill sits 1 px inside its outline.

@@ -22,8 +22,8 @@ Public Class Helpers
 
 
     <DllImport("coredll.dll", EntryPoint:="PlaySound", SetLastError:=True, _
-       CharSet:=CharSet.Ansi, ExactSpelling:=True)> _
-   Public Shared Function PlaySound(ByVal szSound() As Char, _
+       CharSet:=CharSet.Unicode, ExactSpelling:=True)> _
+   Public Shared Function PlaySound(ByVal szSound As String, _
       ByVal hMod As IntPtr, ByVal flags As PlaySoundFlags) As Int32
     End Function
 

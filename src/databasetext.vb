@@ -55,9 +55,9 @@ Module DatabaseText
 
     Public Sub pLoadDbStats(ByRef MySize As Label, ByRef MyRecords As Label, ByRef MyText As TextBox)
         Dim f As New FileInfo(gvCurrentDatabase)
-        ' Size in K is the length divided by 1026 and rounded by CInt, so a 51,300-byte file shows
+        ' Size in K is the length divided by 1024 and rounded by CInt, so a 51,300-byte file shows
         ' 50K.
-        MySize.Text = CInt(f.Length / 1026) & "K"
+        MySize.Text = CInt(f.Length / 1024) & "K"
         MyText.Text = gvCurrentDatabase
         Dim sqlConn As New SqlCeConnection("DataSource=" + gvCurrentDatabase)
         Dim sqlCmd As SqlCeCommand = sqlConn.CreateCommand()
@@ -524,13 +524,15 @@ Module DatabaseText
         ' Published and Pages are Int16. A file value above 32767 raises OverflowException, and
         ' the general handler reports it with the line number.
         Dim iPagesD, iPublishedD As Int16
+        Dim objReader As StreamReader = Nothing
         Try
             ' StreamReader reads UTF-8 unless a byte-order mark names another Unicode encoding.
-            Dim objReader As New StreamReader((iPath))
+            objReader = New StreamReader((iPath))
             Dim iFlag As Boolean = True
             Cursor.ShowWaitCursor(True)
 
             'Skip header and read data from second line
+            objReader.ReadLine()
             Do While objReader.Peek() >= 0 And iFlag
                 ' The counter goes up before the line is read, so it includes a blank line that
                 ' stops the loop. It is also the line number shown in the error messages.
@@ -770,6 +772,7 @@ Module DatabaseText
         Finally
             ' The connection is opened only outside test mode.
             If Not iTestFlag Then sqlConn.Close()
+            If objReader IsNot Nothing Then objReader.Close()
         End Try
     End Sub
 

@@ -247,6 +247,7 @@ Public Class frmGen
         gvReport3(1) = ""
         gvReport3(2) = ""
         ListView.Items.Clear()
+        DoChart = False
 
         ' Condition: At least one series must be selected for graph generation. ####################################################
         If cboGen_Cal1.SelectedIndex = 0 And _

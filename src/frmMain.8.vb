@@ -63,6 +63,7 @@ Partial Public Class frmMain
         'Execute subsequent procedure
 
         lbxMaint.Items.Clear()
+        txtMaint.Text = ""
 
         Select Case cboMaint.SelectedIndex
             Case 0

@@ -127,7 +127,7 @@ Partial Public Class frmMain
         ' Style 4 shows Yes and No buttons. Only Yes deletes.
         If MsgBox("Ok to delete this record?", 4, gvMsgHeader) = MsgBoxResult.Yes Then
             ' lvRow is -1 when no grid row is selected or the selected row is blank.
-            If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0).ToString() = "" Then
+            If dgdEnquire.CurrentRowIndex > -1 AndAlso Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0).ToString() = "" Then
                 lvRow = dgdEnquire.CurrentRowIndex
             Else
                 lvRow = -1
@@ -391,6 +391,7 @@ Partial Public Class frmMain
             'Draw the image on the PictureBox
             SetImage(txtDetails_Path.Text)
         End If
+        ofd.Dispose()
     End Sub
 
     'Set image
@@ -400,6 +401,7 @@ Partial Public Class frmMain
             'This loads the image into the picture box
             bmpTemp = New Bitmap(FileToDisplay)
             ' Draw the image on the picture box. 
+            If Not pbxDetails_Image.Image Is Nothing Then pbxDetails_Image.Image.Dispose()
             pbxDetails_Image.Image = bmpTemp
         Catch
             'The file did not load into the PictureBox!

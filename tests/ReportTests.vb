@@ -112,6 +112,13 @@ Public Class ReportTests
                    ' Every figure is 1 of a scale of 1, so the line runs flat at the top from A to J
                    Assert.True(IsColour(picture, 195, 9, Drawing.Color.Red))
                    Assert.True(IsColour(picture, 160, 9, Drawing.Color.Red))
+
+                   ' No figure above 0: a negative one stands 1 px above the axis
+                   RecordTests.AddRecord(main, "Book K", "A", "Paperback", "Fiction", "Good", "-5")
+                   Choose(gen, "Sum", "Cost", "<Select Calculation>", "<Select Series>", "Author")
+                   Assert.True(IsColour(Chart(gen), 25, 169, Drawing.Color.Red))
+                   Click(gen.pbxGen_Bar)
+                   Assert.Equal(Drawing.Color.Black.ToArgb(), Chart(gen).GetPixel(27, 169).ToArgb())
                End Sub)
     End Sub
 

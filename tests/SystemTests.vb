@@ -19,7 +19,7 @@ Public Class SystemTests
                    Dim options As renrevik.frmDB = OpenOptions(main)
                    Assert.Equal(ProgramFolder & "data.sdf", options.txtDb_Current.Text)
                    Assert.Equal("3", options.lblDB_Records.Text)
-                   Assert.Equal(CInt(New IO.FileInfo(ProgramFolder & "data.sdf").Length / 1026) & "K", options.lblDB_Size.Text)
+                   Assert.Equal(CInt(New IO.FileInfo(ProgramFolder & "data.sdf").Length / 1024) & "K", options.lblDB_Size.Text)
 
                    IO.File.Delete(ProgramFolder & "bk_data.sdf")
                    Messages.Clear()
@@ -101,7 +101,8 @@ Public Class SystemTests
 
     Private Shared Function OpenImport(ByVal main As renrevik.frmMain, ByVal lines As String) As renrevik.frmImport
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "renrevik-import.txt")
-        IO.File.WriteAllText(file, lines)
+        ' The first line is a header, as an export writes it
+        IO.File.WriteAllText(file, "Title,Author,Publisher," & vbLf & lines)
         Click(main.mitImport)
         Dim import As renrevik.frmImport = Application.OpenForms.OfType(Of renrevik.frmImport)().Last()
         Answers.Enqueue(file)
@@ -124,6 +125,7 @@ Public Class SystemTests
 
                    Click(import.btnInOut_Act)
                    Assert.Equal("Importation completed successfully!" & Chr(13) & "Records imported:2", Messages.Last())
+                   Assert.Equal(2L, Count("tRecords"))
                    Assert.Equal("Emma Austen Penguin Paperback Fiction Good isbn1 1 2 3 12.5 20 1815 474 Shelf A Remarks Search",
                                 Sql("Select iTitle||' '||iAuthor||' '||iPublisher||' '||T.iDescription||' '||C.iDescription||' '||X.iDescription||' '||" &
                                     "iISBN||' '||iEdition||' '||iIssue||' '||iVolume||' '||iCost||' '||iValue||' '||iPublished||' '||iPages||' '||" &
