@@ -17,15 +17,15 @@ Partial Public Class frmMain
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmMain))
         Me.mmuMain = New System.Windows.Forms.MainMenu
         Me.mitFile = New System.Windows.Forms.MenuItem
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.mitAbout = New System.Windows.Forms.MenuItem
         Me.MenuItem7 = New System.Windows.Forms.MenuItem
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem
+        Me.mitDB = New System.Windows.Forms.MenuItem
         Me.MenuItem5 = New System.Windows.Forms.MenuItem
         Me.mitImport = New System.Windows.Forms.MenuItem
         Me.MenuItem9 = New System.Windows.Forms.MenuItem
         Me.mitExit = New System.Windows.Forms.MenuItem
         Me.mitAction = New System.Windows.Forms.MenuItem
-        Me.MenuItem11 = New System.Windows.Forms.MenuItem
+        Me.mitReport = New System.Windows.Forms.MenuItem
         Me.MenuItem12 = New System.Windows.Forms.MenuItem
         Me.mitLoan = New System.Windows.Forms.MenuItem
         Me.mitLoan_Postings = New System.Windows.Forms.MenuItem
@@ -36,8 +36,8 @@ Partial Public Class frmMain
         Me.MenuItem2 = New System.Windows.Forms.MenuItem
         Me.mitSearch = New System.Windows.Forms.MenuItem
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem
-        Me.MenuItem8 = New System.Windows.Forms.MenuItem
+        Me.mitPost = New System.Windows.Forms.MenuItem
+        Me.mitMaint = New System.Windows.Forms.MenuItem
         Me.ImageList1 = New System.Windows.Forms.ImageList
         Me.pnlView = New System.Windows.Forms.Panel
         Me.btnView_Export = New System.Windows.Forms.Button
@@ -199,22 +199,22 @@ Partial Public Class frmMain
         Me.Label6 = New System.Windows.Forms.Label
         Me.mmuMain.MenuItems.Add(Me.mitFile)
         Me.mmuMain.MenuItems.Add(Me.mitAction)
-        Me.mitFile.MenuItems.Add(Me.MenuItem1)
+        Me.mitFile.MenuItems.Add(Me.mitAbout)
         Me.mitFile.MenuItems.Add(Me.MenuItem7)
-        Me.mitFile.MenuItems.Add(Me.MenuItem6)
+        Me.mitFile.MenuItems.Add(Me.mitDB)
         Me.mitFile.MenuItems.Add(Me.MenuItem5)
         Me.mitFile.MenuItems.Add(Me.mitImport)
         Me.mitFile.MenuItems.Add(Me.MenuItem9)
         Me.mitFile.MenuItems.Add(Me.mitExit)
         Me.mitFile.Text = "System"
-        Me.MenuItem1.Text = "About"
+        Me.mitAbout.Text = "About"
         Me.MenuItem7.Text = "-"
-        Me.MenuItem6.Text = "Database Options"
+        Me.mitDB.Text = "Database Options"
         Me.MenuItem5.Text = "-"
         Me.mitImport.Text = "Import"
         Me.MenuItem9.Text = "-"
         Me.mitExit.Text = "Exit"
-        Me.mitAction.MenuItems.Add(Me.MenuItem11)
+        Me.mitAction.MenuItems.Add(Me.mitReport)
         Me.mitAction.MenuItems.Add(Me.MenuItem12)
         Me.mitAction.MenuItems.Add(Me.mitLoan)
         Me.mitAction.MenuItems.Add(Me.MenuItem10)
@@ -223,10 +223,10 @@ Partial Public Class frmMain
         Me.mitAction.MenuItems.Add(Me.MenuItem2)
         Me.mitAction.MenuItems.Add(Me.mitSearch)
         Me.mitAction.MenuItems.Add(Me.MenuItem3)
-        Me.mitAction.MenuItems.Add(Me.MenuItem4)
-        Me.mitAction.MenuItems.Add(Me.MenuItem8)
+        Me.mitAction.MenuItems.Add(Me.mitPost)
+        Me.mitAction.MenuItems.Add(Me.mitMaint)
         Me.mitAction.Text = "Action"
-        Me.MenuItem11.Text = "Report Generator"
+        Me.mitReport.Text = "Report Generator"
         Me.MenuItem12.Text = "-"
         Me.mitLoan.MenuItems.Add(Me.mitLoan_Postings)
         Me.mitLoan.MenuItems.Add(Me.mitLoan_Enquire)
@@ -239,8 +239,8 @@ Partial Public Class frmMain
         Me.MenuItem2.Text = "-"
         Me.mitSearch.Text = "Search"
         Me.MenuItem3.Text = "-"
-        Me.MenuItem4.Text = "Postings"
-        Me.MenuItem8.Text = "Maintenance"
+        Me.mitPost.Text = "Postings"
+        Me.mitMaint.Text = "Maintenance"
         Me.ImageList1.Images.Add(CType(resources.GetObject("resource"), System.Drawing.Image))
         Me.ImageList1.Images.Add(CType(resources.GetObject("resource1"), System.Drawing.Image))
         Me.ImageList1.Images.Add(CType(resources.GetObject("resource2"), System.Drawing.Image))

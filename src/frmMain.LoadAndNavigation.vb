@@ -439,19 +439,19 @@ Partial Public Class frmMain
         ShowToolBar("Main")
     End Sub
 
-    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+    Private Sub mitPost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mitPost.Click
         EnqButtonBrowse()
         gvInputMode = "Browse"
         ShowPanel(pnlPost)
         ShowToolBar("Main")
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+    Private Sub mitAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mitAbout.Click
         ShowPanel(pnlAbout)
         ShowToolBar("Main")
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+    Private Sub mitDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mitDB.Click
 
         ' The search is cleared before a form is opened that may change the database contents.
         ClearSearch()
@@ -462,7 +462,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub MenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
+    Private Sub mitMaint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mitMaint.Click
 
         cboMaint.SelectedIndex = 0
         gvInputMode = "Browse"

@@ -147,7 +147,7 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Menu Items"
-    Private Sub MenuItem11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
+    Private Sub mitReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mitReport.Click
         'Desktop general form for miscellaneous setup
         Dim MyForm As New frmGen
         ' Shown modeless, so each click opens another frmGen instance.

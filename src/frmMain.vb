@@ -123,7 +123,7 @@ Partial Public Class frmMain
   Friend WithEvents mitPop_Delete As System.Windows.Forms.MenuItem
   Friend WithEvents mitPop_Edit As System.Windows.Forms.MenuItem
   Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
-  Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+  Friend WithEvents mitReport As System.Windows.Forms.MenuItem
   Friend WithEvents mitLoan_Postings As System.Windows.Forms.MenuItem
   Friend WithEvents mitLoan_Enquire As System.Windows.Forms.MenuItem
   Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
@@ -153,7 +153,7 @@ Partial Public Class frmMain
   Friend WithEvents mitView As System.Windows.Forms.MenuItem
   Friend WithEvents txtDetails_Remarks As System.Windows.Forms.TextBox
   Friend WithEvents mitEnquire As System.Windows.Forms.MenuItem
-  Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+  Friend WithEvents mitAbout As System.Windows.Forms.MenuItem
   Friend WithEvents txtDetails_Search As System.Windows.Forms.TextBox
   Friend WithEvents pnlView As System.Windows.Forms.Panel
   Friend WithEvents txtDetails_Cost As System.Windows.Forms.TextBox
@@ -164,7 +164,7 @@ Partial Public Class frmMain
   Friend WithEvents Label17 As System.Windows.Forms.Label
   Friend WithEvents tbbMaint As System.Windows.Forms.ToolBarButton
   Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
-  Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+  Friend WithEvents mitMaint As System.Windows.Forms.MenuItem
   Friend WithEvents btnMaint_Cancel As System.Windows.Forms.Button
   Friend WithEvents btnMaint_Update As System.Windows.Forms.Button
   Friend WithEvents btnMaint_Edit As System.Windows.Forms.Button
@@ -210,9 +210,9 @@ Partial Public Class frmMain
   Friend WithEvents tclDetails As System.Windows.Forms.TabControl
   Friend WithEvents cboEnquire_Type As System.Windows.Forms.ComboBox
   Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
-  Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+  Friend WithEvents mitDB As System.Windows.Forms.MenuItem
   Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
-  Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+  Friend WithEvents mitPost As System.Windows.Forms.MenuItem
   Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
   Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
   Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox

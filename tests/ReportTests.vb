@@ -4,7 +4,7 @@
 Public Class ReportTests
 
     Private Shared Function OpenGenerator(ByVal main As renrevik.frmMain) As renrevik.frmGen
-        Click(main.MenuItem11)
+        Click(main.mitReport)
         Return Application.OpenForms.OfType(Of renrevik.frmGen)().Last()
     End Function
 

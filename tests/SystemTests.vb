@@ -4,7 +4,7 @@
 Public Class SystemTests
 
     Private Shared Function OpenOptions(ByVal main As renrevik.frmMain) As renrevik.frmDB
-        Click(main.MenuItem6)
+        Click(main.mitDB)
         Return Application.OpenForms.OfType(Of renrevik.frmDB)().Last()
     End Function
 
@@ -175,7 +175,7 @@ Public Class SystemTests
     Public Sub RegistrationRefusesEveryCode()
         Ui.Run(Sub()
                    Dim main As renrevik.frmMain = StartProgram()
-                   Click(main.MenuItem1)
+                   Click(main.mitAbout)
                    Messages.Clear()
                    Answers.Enqueue("ABCD-1234")
                    Click(main.btn_Registration)
