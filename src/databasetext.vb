@@ -777,17 +777,17 @@ Module DatabaseText
     End Sub
 
     ''' <summary>
-    ''' Duplicate check for a lookup description. MyTableName, MyField and MyWorkLoss go into the
+    ''' Duplicate check for a lookup description. MyTableName, MyField and MyWhereField go into the
     ''' SQL text as given; only the compared value is a parameter. MyField must be a numeric id
     ''' column, because the first match is read as an Integer.
     ''' </summary>
-    Public Function fCheckRecord(ByVal MyTableName As String, ByVal MyField As String, ByVal MyWorkLossValue As String, ByVal MyWorkLoss As String, ByVal MyRecordId As Integer) As Boolean
+    Public Function fCheckRecord(ByVal MyTableName As String, ByVal MyField As String, ByVal MyWhereValue As String, ByVal MyWhereField As String, ByVal MyRecordId As Integer) As Boolean
         Dim reccount As Integer
         Dim sqlConn As New SqlCeConnection("DataSource=" + gvCurrentDatabase)
         Dim sqlCmd As SqlCeCommand = sqlConn.CreateCommand()
-        sqlCmd.CommandText = ("Select " + MyField + " from " + MyTableName + " Where " + MyWorkLoss + "=?")
-        sqlCmd.Parameters.Add(New SqlCeParameter("pWorkLossValue", SqlDbType.NVarChar))
-        sqlCmd.Parameters("pWorkLossValue").Value = If(MyWorkLossValue, "")
+        sqlCmd.CommandText = ("Select " + MyField + " from " + MyTableName + " Where " + MyWhereField + "=?")
+        sqlCmd.Parameters.Add(New SqlCeParameter("pWhereValue", SqlDbType.NVarChar))
+        sqlCmd.Parameters("pWhereValue").Value = If(MyWhereValue, "")
         Try
             sqlConn.Open()
             reccount = CType(sqlCmd.ExecuteScalar, Integer)
@@ -813,15 +813,15 @@ Module DatabaseText
     End Function  'fCheckRecord 
 
     ''' <summary>
-    ''' Returns the id whose MyWorkLoss column equals the value. It returns 0 when no row matches
+    ''' Returns the id whose MyWhereField column equals the value. It returns 0 when no row matches
     ''' and also 0 after an error.
     ''' </summary>
-    Public Function fRetrieveId(ByVal MyTableName As String, ByVal MyField As String, ByVal MyWorkLossValue As String, ByVal MyWorkLoss As String) As Integer
+    Public Function fRetrieveId(ByVal MyTableName As String, ByVal MyField As String, ByVal MyWhereValue As String, ByVal MyWhereField As String) As Integer
         Dim sqlConn As New SqlCeConnection("DataSource=" + gvCurrentDatabase)
         Dim sqlCmd As SqlCeCommand = sqlConn.CreateCommand()
-        sqlCmd.CommandText = ("Select " + MyField + " from " + MyTableName + " Where " + MyWorkLoss + "=?")
-        sqlCmd.Parameters.Add(New SqlCeParameter("pWorkLossValue", SqlDbType.NVarChar))
-        sqlCmd.Parameters("pWorkLossValue").Value = If(MyWorkLossValue, "")
+        sqlCmd.CommandText = ("Select " + MyField + " from " + MyTableName + " Where " + MyWhereField + "=?")
+        sqlCmd.Parameters.Add(New SqlCeParameter("pWhereValue", SqlDbType.NVarChar))
+        sqlCmd.Parameters("pWhereValue").Value = If(MyWhereValue, "")
         Try
             sqlConn.Open()
             Return (CType(sqlCmd.ExecuteScalar, Integer))
@@ -837,17 +837,17 @@ Module DatabaseText
     End Function  'fRetrieveId 
 
     ''' <summary>
-    ''' Any MyInputType other than "Insert" runs an update. MyWorkLossValue is placed in the SQL
+    ''' Any MyInputType other than "Insert" runs an update. MyWhereValue is placed in the SQL
     ''' text unquoted, so it must be a numeric id; the new text itself is a parameter.
     ''' </summary>
     Public Sub pUpdateDbMaintenance(ByVal MyInputType As String, ByVal MyTableName As String, ByVal MyField As String, ByVal MyFieldValue As String, _
-           ByVal MyWorkLossValue As String, ByVal MyWorkLoss As String)
+           ByVal MyWhereValue As String, ByVal MyWhereField As String)
         Dim sqlConn As New SqlCeConnection("DataSource=" + gvCurrentDatabase)
         Dim sqlCmd As SqlCeCommand = sqlConn.CreateCommand()
         If MyInputType = "Insert" Then
             sqlCmd.CommandText = "Insert into " + MyTableName + " ( " + MyField + " ) Values ( ?)"
         Else 'update
-            sqlCmd.CommandText = "Update " + MyTableName + " Set " + MyField + "=? Where " + MyWorkLoss + "=" + MyWorkLossValue
+            sqlCmd.CommandText = "Update " + MyTableName + " Set " + MyField + "=? Where " + MyWhereField + "=" + MyWhereValue
         End If
         sqlCmd.Parameters.Add(New SqlCeParameter("pFieldValue", SqlDbType.NVarChar))
         sqlCmd.Parameters("pFieldValue").Value = If(MyFieldValue, "")

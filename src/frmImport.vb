@@ -14,7 +14,7 @@ Partial Public Class frmImport
 
     End Sub
 
-    Private Sub frmSearch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmImport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The Act handler only imports while this caption reads "Import", so changing the text
         ' here turns the button into a no-op.
         btnInOut_Act.Text = "Import"

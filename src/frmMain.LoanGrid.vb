@@ -35,30 +35,30 @@ Partial Public Class frmMain
     Private Sub bntGrid_Loaned_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bntGrid_Loaned.Click
         'Grid list of borrowed records to date - Live and overdue
         'Assign the Sort By Field from the combo box control
-        Dim findSortBy As String
-        findSortBy = "Select * from tLoan"
-        findSortBy = findSortBy & " Order by " & fSortBy(cboLoan_Sort.SelectedIndex)
+        Dim sSearch As String
+        sSearch = "Select * from tLoan"
+        sSearch = sSearch & " Order by " & fSortBy(cboLoan_Sort.SelectedIndex)
 
         ' Reset before searching so a failed search leaves a count of 0 and the navigation buttons
         ' still parse a number.
         lblLoan_Found.Text = "0"
         lblLoan_SearchType.Text = "Listed : All Loaned Records"
-        If fSearchLoanDB(findSortBy, False) = True Then
+        If fSearchLoanDB(sSearch, False) = True Then
             ' The navigation buttons treat this count as the number of grid rows.
             lblLoan_Found.Text = CType(dtLoan.DefaultView.Count, String)
         End If
     End Sub
     Private Sub bntGrid_Orverdue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bntGrid_Orverdue.Click
         'Grid Overdue Listings via current date mechanism
-        Dim findSortBy As String
+        Dim sSearch As String
         ' The query holds one positional "?" parameter. This call passes True where the
         ' all-records list passes False.
-        findSortBy = "Select * from tLoan Where iDateIn<?"
-        findSortBy = findSortBy & " Order by " & fSortBy(cboLoan_Sort.SelectedIndex)
+        sSearch = "Select * from tLoan Where iDateIn<?"
+        sSearch = sSearch & " Order by " & fSortBy(cboLoan_Sort.SelectedIndex)
 
         lblLoan_Found.Text = "0"
         lblLoan_SearchType.Text = "Listed : Overdue Records"
-        If fSearchLoanDB(findSortBy, True) = True Then
+        If fSearchLoanDB(sSearch, True) = True Then
             lblLoan_Found.Text = CType(dtLoan.DefaultView.Count, String)
         End If
     End Sub
