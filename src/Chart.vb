@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports System.Drawing
 
 ''' <summary>
-''' Draws up to two series of ten values from gvReport1. The plot origin is at (20, 170), and y
+''' Draws up to two series of ten values from gvReportValues. The plot origin is at (20, 170), and y
 ''' grows downwards.
 ''' </summary>
 Public Class Chart
@@ -70,18 +70,18 @@ Public Class Chart
 
         e.Graphics.DrawString("x scale 100 = " & MaxScale, myfont, mybrush1, 10, 185)
 
-        ' A key row is drawn only when gvReport2(1) holds text and its series is shown. Red and
+        ' A key row is drawn only when gvReportGroups(1) holds text and its series is shown. Red and
         ' blue match the series colours in the plot methods.
-        If gvReport2(1) <> "" And MyShow1 Then
+        If gvReportGroups(1) <> "" And MyShow1 Then
             e.Graphics.DrawRectangle(mypen, 10, 195, 20, 10)
             e.Graphics.FillRectangle(mybrush2, 11, 196, 19, 9)
-            e.Graphics.DrawString(gvReport3(1), myfont, mybrush1, 40, 196)
+            e.Graphics.DrawString(gvReportSeries(1), myfont, mybrush1, 40, 196)
         End If
 
-        If gvReport2(1) <> "" And MyShow2 Then
+        If gvReportGroups(1) <> "" And MyShow2 Then
             e.Graphics.DrawRectangle(mypen, 10, 205, 20, 10)
             e.Graphics.FillRectangle(mybrush3, 11, 206, 19, 9)
-            e.Graphics.DrawString(gvReport3(2), myfont, mybrush1, 40, 206)
+            e.Graphics.DrawString(gvReportSeries(2), myfont, mybrush1, 40, 206)
         End If
 
         mybrush1.Dispose()
@@ -112,19 +112,19 @@ Public Class Chart
         If MaxScale = 0 Then MaxScale = 1
 
         If MyShow1 Then
-            If gvReport1(1, 1) Then
-                Y1 = gvReport1(1, 1) * 161 / MaxScale
+            If gvReportValues(1, 1) Then
+                Y1 = gvReportValues(1, 1) * 161 / MaxScale
                 ' Keeps small or negative values 1 px above the axis so they stay visible.
                 If Y1 < 1 Then Y1 = 1
                 e.Graphics.DrawLine(mypen, AxisOriginX, AxisOriginY, 30, 170 - Y1)
             End If
 
             For i = 2 To 10
-                If gvReport1(1, i) Then
+                If gvReportValues(1, i) Then
                     ' A zero value is skipped without updating Y1, so the next segment starts at
                     ' column i-1 at the last nonzero height.
                     LastOne = Y1
-                    Y1 = gvReport1(1, i) * 161 / MaxScale
+                    Y1 = gvReportValues(1, i) * 161 / MaxScale
                     If Y1 < 1 Then Y1 = 1
                     e.Graphics.DrawLine(mypen, (20 * (i - 1)) + 10, 170 - LastOne, (20 * i) + 10, 170 - Y1)
                 End If
@@ -132,16 +132,16 @@ Public Class Chart
         End If
 
         If MyShow2 Then
-            If gvReport1(2, 1) Then
-                Y2 = gvReport1(2, 1) * 161 / MaxScale
+            If gvReportValues(2, 1) Then
+                Y2 = gvReportValues(2, 1) * 161 / MaxScale
                 If Y2 < 1 Then Y2 = 1
                 e.Graphics.DrawLine(mypen2, AxisOriginX, AxisOriginY, 30, 170 - Y2)
             End If
 
             For i = 2 To 10
-                If gvReport1(2, i) Then
+                If gvReportValues(2, i) Then
                     LastOne = Y2
-                    Y2 = gvReport1(2, i) * 161 / MaxScale
+                    Y2 = gvReportValues(2, i) * 161 / MaxScale
                     If Y2 < 1 Then Y2 = 1
                     e.Graphics.DrawLine(mypen2, (20 * (i - 1)) + 10, 170 - LastOne, (20 * i) + 10, 170 - Y2)
                 End If
@@ -151,15 +151,15 @@ Public Class Chart
         ' Dots are drawn after all lines so that no line covers them.
         For i = 1 To 10
             If MyShow1 Then
-                If gvReport1(1, i) Then
-                    Y1 = gvReport1(1, i) * 161 / MaxScale
+                If gvReportValues(1, i) Then
+                    Y1 = gvReportValues(1, i) * 161 / MaxScale
                     If Y1 < 1 Then Y1 = 1
                     e.Graphics.FillEllipse(mybrush, (20 * i) + 10, 170 - Y1, 3, 3)
                 End If
             End If
             If MyShow2 Then
-                If gvReport1(2, i) Then
-                    Y2 = gvReport1(2, i) * 161 / MaxScale
+                If gvReportValues(2, i) Then
+                    Y2 = gvReportValues(2, i) * 161 / MaxScale
                     If Y2 < 1 Then Y2 = 1
                     e.Graphics.FillEllipse(mybrush, (20 * i) + 10, 170 - Y2, 3, 3)
                 End If
@@ -192,8 +192,8 @@ Public Class Chart
         ' Each fill sits 1 px inside its outline.
         For i = 1 To 10
             If MyShow2 Then
-                If gvReport1(2, i) Then
-                    Y2 = gvReport1(2, i) * 100 / MaxScale
+                If gvReportValues(2, i) Then
+                    Y2 = gvReportValues(2, i) * 100 / MaxScale
                     ' A value under 0.5% still gets a 1% bar, which is 1 px tall.
                     If Y2 < 1 Then Y2 = 1
                     e.Graphics.DrawRectangle(mypen, (20 * i) + 5, 170 - CInt(Int(Y2 * 161 / 100)), 13, CInt(Int(Y2 * 161 / 100)))
@@ -201,8 +201,8 @@ Public Class Chart
                 End If
             End If
             If MyShow1 Then
-                If gvReport1(1, i) Then
-                    Y1 = gvReport1(1, i) * 100 / MaxScale
+                If gvReportValues(1, i) Then
+                    Y1 = gvReportValues(1, i) * 100 / MaxScale
                     If Y1 < 1 Then Y1 = 1
                     e.Graphics.DrawRectangle(mypen, 20 * i, 170 - CInt(Int(Y1 * 161 / 100)), 13, CInt(Int(Y1 * 161 / 100)))
                     e.Graphics.FillRectangle(mybrush, 20 * i + 1, 170 - CInt(Int(Y1 * 161 / 100)) + 1, 12, CInt(Int(Y1 * 161 / 100)) - 1)
@@ -225,13 +225,13 @@ Public Class Chart
         Dim MaxValue As Long = 0
         For i = 1 To 10
             If MyShow1 Then
-                If gvReport1(1, i) > MaxValue Then
-                    MaxValue = gvReport1(1, i)
+                If gvReportValues(1, i) > MaxValue Then
+                    MaxValue = gvReportValues(1, i)
                 End If
             End If
             If MyShow2 Then
-                If gvReport1(2, i) > MaxValue Then
-                    MaxValue = gvReport1(2, i)
+                If gvReportValues(2, i) > MaxValue Then
+                    MaxValue = gvReportValues(2, i)
                 End If
             End If
         Next i

@@ -20,9 +20,9 @@ Module Declarations
     ''' Rows 1 and 2 are the two series, and columns 1 to 10 hold their values. Chart never reads
     ''' index 0.
     ''' </summary>
-    Public gvReport1(2, 10) As Long
-    Public gvReport2(10) As String
-    Public gvReport3(2) As String
+    Public gvReportValues(2, 10) As Long
+    Public gvReportGroups(10) As String
+    Public gvReportSeries(2) As String
 
     ' General settings
     Public gvMsgHeader As String = "Selnorex Books"

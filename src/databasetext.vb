@@ -202,13 +202,13 @@ Module DatabaseText
             sqlCmdRec.ExecuteNonQuery()
             'loan module
 
-            sqlCmdRec.CommandText = pCreateTable1()
+            sqlCmdRec.CommandText = pCreateLoanTable()
             sqlCmdRec.ExecuteNonQuery()
             sqlCmdRec.CommandText = "CREATE INDEX idxLoan_RecordId ON tLoan (iRecordId)"
             sqlCmdRec.Prepare()
             sqlCmdRec.ExecuteNonQuery()
 
-            sqlCmdRec.CommandText = pCreateTable2()
+            sqlCmdRec.CommandText = pCreateLoanHistoryTable()
             sqlCmdRec.ExecuteNonQuery()
             sqlCmdRec.CommandText = "CREATE INDEX idxLoanHistroy_RecordId ON tLoanHistory (iRecordId)"
             sqlCmdRec.Prepare()
@@ -1339,12 +1339,12 @@ Module DatabaseText
                 If myVersionNo < 2 Then
                     sqlCmd.CommandText = "Create Table tVersion(iVersion int not null)"
                     sqlCmd.ExecuteNonQuery()
-                    sqlCmd.CommandText = pCreateTable1()
+                    sqlCmd.CommandText = pCreateLoanTable()
                     sqlCmd.ExecuteNonQuery()
                     sqlCmd.CommandText = "CREATE INDEX idxLoan_RecordId ON tLoan (iRecordId)"
                     sqlCmd.Prepare()
                     sqlCmd.ExecuteNonQuery()
-                    sqlCmd.CommandText = pCreateTable2()
+                    sqlCmd.CommandText = pCreateLoanHistoryTable()
                     sqlCmd.ExecuteNonQuery()
                     sqlCmd.CommandText = "CREATE INDEX idxLoanHistroy_RecordId ON tLoanHistory (iRecordId)"
                     sqlCmd.Prepare()
@@ -1701,9 +1701,9 @@ Module DatabaseText
     End Sub 'gpRemoveRow
 
     ''' <summary>
-    ''' Builds a grouped summary into gvReport1 and gvReport2. MyCal1 and MyCal2 name SQL aggregate
-    ''' functions, applied to the fields chosen by MySer1 and MySer2; MyGrp picks the grouping
-    ''' field. At least one of MyCal1 and MyCal2 must be non-empty, or the statement has no Select
+    ''' Builds a grouped summary into gvReportValues and gvReportGroups. MyCal1 and MyCal2 name SQL
+    ''' aggregate functions, applied to the fields chosen by MySer1 and MySer2; MyGrp picks the
+    ''' grouping field. At least one of MyCal1 and MyCal2 must be non-empty, or the statement has no Select
     ''' part. Any error is shown and returns False.
     ''' </summary>
     Public Function gfReport(ByVal MyDate As Int32, ByVal MyDate1 As String, ByVal MyDate2 As String, ByVal MyCal1 As String, _
@@ -1775,8 +1775,8 @@ Module DatabaseText
             kount = 0
             ' Slots 0 to 10 are cleared. Rows fill slots 1 to 10, and slot 0 is never filled.
             For kount = 0 To 10
-                gvReport1(1, kount) = 0
-                gvReport1(2, kount) = 0
+                gvReportValues(1, kount) = 0
+                gvReportValues(2, kount) = 0
             Next
 
             kount = 0
@@ -1785,15 +1785,15 @@ Module DatabaseText
                 kount = kount + 1
                 ' CType to Integer rounds, so an average of 12.6 is stored as 13. A NULL aggregate
                 ' makes the cast throw, and the report returns False.
-                gvReport1(1, kount) = CType(sqlReader.GetValue(0), Integer)
+                gvReportValues(1, kount) = CType(sqlReader.GetValue(0), Integer)
                 ' Column layout: with both aggregates, columns 0 and 1 are the figures and column
                 ' 2 is the label. Otherwise column 0 is the figure and column 1 the label, so a
-                ' lone MyCal2 result lands in gvReport1(1, ...).
+                ' lone MyCal2 result lands in gvReportValues(1, ...).
                 If MyCal1 <> "" And MyCal2 <> "" Then 'dates and two variables
-                    gvReport1(2, kount) = CType(sqlReader.GetValue(1), Integer)
-                    gvReport2(kount) = CType(sqlReader.GetValue(2), String)
+                    gvReportValues(2, kount) = CType(sqlReader.GetValue(1), Integer)
+                    gvReportGroups(kount) = CType(sqlReader.GetValue(2), String)
                 Else
-                    gvReport2(kount) = CType(sqlReader.GetValue(1), String)
+                    gvReportGroups(kount) = CType(sqlReader.GetValue(1), String)
                 End If
 
             Loop

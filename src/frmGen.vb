@@ -217,9 +217,9 @@ Public Class frmGen
             Dim LVItemSub1 As New System.Windows.Forms.ListViewItem.ListViewSubItem
             Dim LVItemSub2 As New System.Windows.Forms.ListViewItem.ListViewSubItem
             Dim LVItemSub3 As New System.Windows.Forms.ListViewItem.ListViewSubItem
-            LVItemSub1.Text = gvReport2(x)
-            LVItemSub2.Text = gvReport1(1, x)
-            LVItemSub3.Text = gvReport1(2, x)
+            LVItemSub1.Text = gvReportGroups(x)
+            LVItemSub2.Text = gvReportValues(1, x)
+            LVItemSub3.Text = gvReportValues(2, x)
             LVItem.SubItems.Add(LVItemSub1)
             LVItem.SubItems.Add(LVItemSub2)
             LVItem.SubItems.Add(LVItemSub3)
@@ -240,12 +240,12 @@ Public Class frmGen
 
         'reset Report values
         For x = 0 To 10
-            gvReport1(1, x) = 0
-            gvReport1(2, x) = 0
-            gvReport2(x) = 0
+            gvReportValues(1, x) = 0
+            gvReportValues(2, x) = 0
+            gvReportGroups(x) = 0
         Next x
-        gvReport3(1) = ""
-        gvReport3(2) = ""
+        gvReportSeries(1) = ""
+        gvReportSeries(2) = ""
         ListView.Items.Clear()
         DoChart = False
 
@@ -308,8 +308,8 @@ Public Class frmGen
             Call PopulateView()
             ' Series names are stored only after the report succeeds. They are cleared at the
             ' start of each generate.
-            gvReport3(1) = cboGen_Ser1.Text
-            gvReport3(2) = cboGen_Ser2.Text
+            gvReportSeries(1) = cboGen_Ser1.Text
+            gvReportSeries(2) = cboGen_Ser2.Text
             MsgBox("Report generated successfully!")
         End If
 
@@ -326,12 +326,12 @@ Public Class frmGen
 
         'reset Report values
         For x = 0 To 10
-            gvReport1(1, x) = 0
-            gvReport1(2, x) = 0
-            gvReport2(x) = 0
+            gvReportValues(1, x) = 0
+            gvReportValues(2, x) = 0
+            gvReportGroups(x) = 0
         Next x
-        gvReport3(1) = ""
-        gvReport3(2) = ""
+        gvReportSeries(1) = ""
+        gvReportSeries(2) = ""
         ListView.Items.Clear()
         DoChart = False
         pnlGfx.Refresh()
@@ -455,12 +455,12 @@ Public Class frmGen
 
         'reset Report values
         For x = 0 To 10
-            gvReport1(1, x) = 0
-            gvReport1(2, x) = 0
-            gvReport2(x) = 0
+            gvReportValues(1, x) = 0
+            gvReportValues(2, x) = 0
+            gvReportGroups(x) = 0
         Next x
-        gvReport3(1) = ""
-        gvReport3(2) = ""
+        gvReportSeries(1) = ""
+        gvReportSeries(2) = ""
         ListView.Items.Clear()
         DoChart = False
 
@@ -484,12 +484,12 @@ Public Class frmGen
 
         'reset Report values
         For x = 0 To 10
-            gvReport1(1, x) = 0
-            gvReport1(2, x) = 0
-            gvReport2(x) = 0
+            gvReportValues(1, x) = 0
+            gvReportValues(2, x) = 0
+            gvReportGroups(x) = 0
         Next x
-        gvReport3(1) = ""
-        gvReport3(2) = ""
+        gvReportSeries(1) = ""
+        gvReportSeries(2) = ""
         ListView.Items.Clear()
         DoChart = False
 

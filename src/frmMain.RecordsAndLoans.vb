@@ -269,9 +269,9 @@ Partial Public Class frmMain
 
     'Select enquiry
     Private Sub btnEnquire_Type_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEnquire_Type.Click
-        Dim lvArg1 As String
-        Dim lvArg2 As String
-        Dim lvArg3 As String
+        Dim lvStatValue As String
+        Dim lvWhere As String
+        Dim lvSQL As String
 
         ' Index 0 runs no search. Only choices 1 to 5 ask pLoadRdStats for a value.
         If cboEnquire_Type.SelectedIndex > 0 Then
@@ -283,42 +283,42 @@ Partial Public Class frmMain
 
             'Load Statistics List Arguments
             If cboEnquire_Type.SelectedIndex < 6 Then
-                lvArg1 = pLoadRdStats(cboEnquire_Type.SelectedIndex)
+                lvStatValue = pLoadRdStats(cboEnquire_Type.SelectedIndex)
             Else
                 ' A single space rather than an empty string lets the check below pass, so these
                 ' choices run with no extra filter.
-                lvArg1 = " "
+                lvStatValue = " "
             End If
 
             ' An empty result from pLoadRdStats ends the search with "No records found".
-            If Not lvArg1 = "" Then
-                ' lvArg1 is added straight into the SQL text. For example, choice 1 with a value
-                ' of 12.5 adds " and R.iCost=12.5" before "order by iTitle". Choice 5 returns rows
-                ' with a record id greater than the value.
+            If Not lvStatValue = "" Then
+                ' lvStatValue is added straight into the SQL text. For example, choice 1 with a
+                ' value of 12.5 adds " and R.iCost=12.5" before "order by iTitle". Choice 5 returns
+                ' rows with a record id greater than the value.
                 Select Case cboEnquire_Type.SelectedIndex
                     Case 1
-                        lvArg2 = " and R.iCost=" & lvArg1
+                        lvWhere = " and R.iCost=" & lvStatValue
                     Case 2
-                        lvArg2 = " and R.iValue=" & lvArg1
+                        lvWhere = " and R.iValue=" & lvStatValue
                     Case 3
-                        lvArg2 = " and R.iPublished=" & lvArg1
+                        lvWhere = " and R.iPublished=" & lvStatValue
                     Case 4
-                        lvArg2 = " and R.iPages=" & lvArg1
+                        lvWhere = " and R.iPages=" & lvStatValue
                     Case 5
-                        lvArg2 = " and R.iRecordId>" & lvArg1
+                        lvWhere = " and R.iRecordId>" & lvStatValue
                     Case 6
-                        lvArg2 = ""
+                        lvWhere = ""
                 End Select
 
                 ' This is an inner join to the three lookup tables, so a record whose type,
                 ' category or rate id has no matching row is never returned.
-                lvArg3 = "Select R.*,T.iDescription iTypeDescription,C.iDescription iCategoryDescription," _
+                lvSQL = "Select R.*,T.iDescription iTypeDescription,C.iDescription iCategoryDescription," _
                     & "X.iDescription iRateDescription From tRecords R,tType T,tCategory C,tRate X Where T.iTypeId=R.iTypeid and C.iCategoryId=R.iCategoryid and " _
-                    & " X.iRateId=R.iRateid" & lvArg2 & " order by iTitle"
+                    & " X.iRateId=R.iRateid" & lvWhere & " order by iTitle"
 
                 ShowWaitCursor(True)
 
-                If fSearchDB(lvArg3) = False Then
+                If fSearchDB(lvSQL) = False Then
                     MsgBox("No records found.", 0, gvMsgHeader)
                 Else
                     'Save values and set grid

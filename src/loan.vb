@@ -34,7 +34,7 @@ Module loan
 
     End Sub
 
-    Public Function pCreateTable1() As String
+    Public Function pCreateLoanTable() As String
 
         Dim SqlString As String
 
@@ -48,11 +48,11 @@ Module loan
         ' Not null, so a row cannot be stored without a return date.
         SqlString = SqlString & "iDateIn DateTime not null)"
 
-        pCreateTable1 = SqlString
+        pCreateLoanTable = SqlString
 
     End Function
 
-    Public Function pCreateTable2() As String
+    Public Function pCreateLoanHistoryTable() As String
 
         Dim SqlString As String
 
@@ -67,7 +67,7 @@ Module loan
         SqlString = SqlString & "iDateOut DateTime not null,"
         SqlString = SqlString & "iLoanDays Int not null)"
 
-        pCreateTable2 = SqlString
+        pCreateLoanHistoryTable = SqlString
 
     End Function
 
