@@ -98,7 +98,7 @@ Partial Public Class frmMain
     Private Sub btnInput_Edit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnInput_Edit.Click, mitPop_Edit.Click
 
         If txtDetails_Title.Text = "" Then
-            MsgBox("No record to edit.", 0, gvMsgHeader)
+            MsgBox("No record to edit.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
@@ -120,12 +120,12 @@ Partial Public Class frmMain
         Dim lvRow As Integer
 
         If txtDetails_Title.Text = "" Then
-            MsgBox("No record to delete.", 0, gvMsgHeader)
+            MsgBox("No record to delete.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
-        ' Style 4 shows Yes and No buttons. Only Yes deletes.
-        If MsgBox("Ok to delete this record?", 4, gvMsgHeader) = MsgBoxResult.Yes Then
+        ' Only Yes deletes.
+        If MsgBox("Ok to delete this record?", MsgBoxStyle.YesNo, gvMsgHeader) = MsgBoxResult.Yes Then
             ' lvRow is -1 when no grid row is selected or the selected row is blank.
             If dgdEnquire.CurrentRowIndex > -1 AndAlso Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0).ToString() = "" Then
                 lvRow = dgdEnquire.CurrentRowIndex
@@ -143,7 +143,7 @@ Partial Public Class frmMain
     Private Sub btnInput_Duplicate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnInput_Duplicate.Click, mitpop_Duplicate.Click
 
         If txtDetails_Title.Text = "" Then
-            MsgBox("No record to duplicate.", 0, gvMsgHeader)
+            MsgBox("No record to duplicate.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
@@ -172,28 +172,28 @@ Partial Public Class frmMain
 
         'Title has to be entered
         If txtDetails_Title.Text = "" Then
-            MsgBox("Please enter title.", 0, gvMsgHeader)
+            MsgBox("Please enter title.", MsgBoxStyle.OkOnly, gvMsgHeader)
             txtDetails_Title.Focus()
             Exit Sub
         End If
 
         'Type is to be selected
         If cboDetails_Type.SelectedIndex = -1 Then
-            MsgBox("Please select type.", 0, gvMsgHeader)
+            MsgBox("Please select type.", MsgBoxStyle.OkOnly, gvMsgHeader)
             cboDetails_Type.Focus()
             Exit Sub
         End If
 
         'Category is to be selected
         If cboDetails_Category.SelectedIndex = -1 Then
-            MsgBox("Please select category.", 0, gvMsgHeader)
+            MsgBox("Please select category.", MsgBoxStyle.OkOnly, gvMsgHeader)
             cboDetails_Category.Focus()
             Exit Sub
         End If
 
         'Rating is to be selected
         If cboDetails_Rate.SelectedIndex = -1 Then
-            MsgBox("Please select rating.", 0, gvMsgHeader)
+            MsgBox("Please select rating.", MsgBoxStyle.OkOnly, gvMsgHeader)
             cboDetails_Rate.Focus()
             Exit Sub
         End If
@@ -319,13 +319,13 @@ Partial Public Class frmMain
                 ShowWaitCursor(True)
 
                 If fSearchDB(lvSQL) = False Then
-                    MsgBox("No records found.", 0, gvMsgHeader)
+                    MsgBox("No records found.", MsgBoxStyle.OkOnly, gvMsgHeader)
                 Else
                     'Save values and set grid
                     lblSearch_Found.Text = dtRecords.DefaultView.Count
                 End If
             Else
-                MsgBox("No records found.", 0, gvMsgHeader)
+                MsgBox("No records found.", MsgBoxStyle.OkOnly, gvMsgHeader)
             End If
 
             ShowWaitCursor(False)
@@ -340,10 +340,10 @@ Partial Public Class frmMain
             If dgdEnquire.CurrentRowIndex > -1 And Not dgdEnquire(dgdEnquire.CurrentRowIndex, 0).ToString() = "" Then  'If there are no records or no row is selected then exit
                 gpDbExport(0)
             Else
-                MsgBox("No records to export.", 0, gvMsgHeader)
+                MsgBox("No records to export.", MsgBoxStyle.OkOnly, gvMsgHeader)
             End If
         Catch exc As IndexOutOfRangeException
-            MsgBox("No records to export.", 0, gvMsgHeader)
+            MsgBox("No records to export.", MsgBoxStyle.OkOnly, gvMsgHeader)
         End Try
     End Sub
 
@@ -366,10 +366,10 @@ Partial Public Class frmMain
                 'Export current record
                 gpDbExport(dgdEnquire(dgdEnquire.CurrentRowIndex, 18))
             Else
-                MsgBox("No records to export.", 0, gvMsgHeader)
+                MsgBox("No records to export.", MsgBoxStyle.OkOnly, gvMsgHeader)
             End If
         Catch exc As IndexOutOfRangeException
-            MsgBox("No records to export.", 0, gvMsgHeader)
+            MsgBox("No records to export.", MsgBoxStyle.OkOnly, gvMsgHeader)
         End Try
     End Sub
 
@@ -477,18 +477,18 @@ Partial Public Class frmMain
 
         'Check there is a record to update
         If txtLoan_Title.Text = "" Then
-            MsgBox("No details to update.", 0, gvMsgHeader)
+            MsgBox("No details to update.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
         'Check dates
         If dtpDateIn.Value < dtpDateOut.Value Then
-            MsgBox("Due date cannot be smaller than out date.", 0, gvMsgHeader)
+            MsgBox("Due date cannot be smaller than out date.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
         If txtLoan_ToWhom.Text = "" Then
-            MsgBox("Please enter To Whom details.", 0, gvMsgHeader)
+            MsgBox("Please enter To Whom details.", MsgBoxStyle.OkOnly, gvMsgHeader)
             txtLoan_ToWhom.Focus()
             Exit Sub
         End If
@@ -521,13 +521,13 @@ Partial Public Class frmMain
 
         'Check there is a record to update
         If txtLoan_Title.Text = "" Then
-            MsgBox("No details to cancel.", 0, gvMsgHeader)
+            MsgBox("No details to cancel.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
         'Check loan status
         If txtLoan_Status.Text = "Available" Then
-            MsgBox("This record is not loaned out.", 0, gvMsgHeader)
+            MsgBox("This record is not loaned out.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
@@ -559,22 +559,22 @@ Partial Public Class frmMain
 
 
         If txtLoan_Title.Text = "" Then
-            MsgBox("No details to update.", 0, gvMsgHeader)
+            MsgBox("No details to update.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
         If txtLoan_Status.Text = "Available" Then
-            MsgBox("This record is not loaned out.", 0, gvMsgHeader)
+            MsgBox("This record is not loaned out.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
         If dtpDateIn.Value < dtpDateOut.Value Then
-            MsgBox("Due date cannot be smaller than out date.", 0, gvMsgHeader)
+            MsgBox("Due date cannot be smaller than out date.", MsgBoxStyle.OkOnly, gvMsgHeader)
             Exit Sub
         End If
 
         If txtLoan_ToWhom.Text = "" Then
-            MsgBox("Please enter To Whom details.", 0, gvMsgHeader)
+            MsgBox("Please enter To Whom details.", MsgBoxStyle.OkOnly, gvMsgHeader)
             txtLoan_ToWhom.Focus()
             Exit Sub
         End If
