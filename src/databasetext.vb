@@ -527,7 +527,7 @@ Module DatabaseText
         Dim objReader As StreamReader = Nothing
         Try
             ' StreamReader reads UTF-8 unless a byte-order mark names another Unicode encoding.
-            objReader = New StreamReader((iPath))
+            objReader = New StreamReader(iPath)
             Dim iFlag As Boolean = True
             Cursor.ShowWaitCursor(True)
 

@@ -37,7 +37,7 @@ Partial Public Class frmDB
                 System.IO.File.Delete(gvCurrentFolder & gvDatabaseName)
             End If
             ' Sample records are added only when Sample is checked.
-            pCreateDB(CBool(IIf(cbxDB_Purge.Checked = True, True, False)), gvDatabaseName)
+            pCreateDB(cbxDB_Purge.Checked, gvDatabaseName)
         Else
             ' Keep checked: the file is reused and only its records are removed.
             Call pDeleteDB()

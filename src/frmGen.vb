@@ -79,7 +79,6 @@ Public Class frmGen
         Call ClearArray(1) ' Calcs fields
         ' Flag becomes True only if at least one string field exists to group by.
         Dim Flag As Boolean = False
-        Flag = False
 
         ' clear array
         Call ClearArray(4) ' Group field array
