@@ -99,14 +99,14 @@ Module DatabaseText
     End Sub 'pdbVersion
 
     ''' <summary>
-    ''' Returns one summary figure as text, chosen by MySQL. 1 is the highest cost, 2 the highest
-    ''' value, 3 the lowest iPublished, 4 the most pages, and 5 the highest record id minus 10. Any
-    ''' other value leaves no command text to run.
+    ''' Returns one summary figure as text, chosen by MyEnquiry. 1 is the highest cost, 2 the
+    ''' highest value, 3 the lowest iPublished, 4 the most pages, and 5 the highest record id minus
+    ''' 10. Any other value leaves no command text to run.
     ''' </summary>
-    Public Function pLoadRdStats(ByVal MySQL As Integer) As String
+    Public Function pLoadRdStats(ByVal MyEnquiry As Integer) As String
         Dim sqlConn As New SqlCeConnection("DataSource=" + gvCurrentDatabase)
         Dim sqlCmd As SqlCeCommand = sqlConn.CreateCommand()
-        Select Case MySQL
+        Select Case MyEnquiry
             Case 1
                 sqlCmd.CommandText = "Select Max(iCost) from trecords"
             Case 2

@@ -22,7 +22,7 @@ Partial Public Class frmDB
     Friend WithEvents InputPanel1 As Microsoft.WindowsCE.Forms.InputPanel
     Friend WithEvents txtDb_Current As System.Windows.Forms.TextBox
     Friend WithEvents btnDb_Purge As System.Windows.Forms.Button
-    Friend WithEvents cbxDB_Purge As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxDB_Sample As System.Windows.Forms.CheckBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents btnDB_Path As System.Windows.Forms.Button
@@ -36,7 +36,7 @@ Partial Public Class frmDB
         Me.btnDb_Default = New System.Windows.Forms.Button
         Me.btnDB_Path = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
-        Me.cbxDB_Purge = New System.Windows.Forms.CheckBox
+        Me.cbxDB_Sample = New System.Windows.Forms.CheckBox
         Me.btnDb_Purge = New System.Windows.Forms.Button
         Me.cbxDb_backup = New System.Windows.Forms.CheckBox
         Me.btnDB_Compact = New System.Windows.Forms.Button
@@ -56,7 +56,7 @@ Partial Public Class frmDB
         Me.pnlDB.Controls.Add(Me.btnDb_Default)
         Me.pnlDB.Controls.Add(Me.btnDB_Path)
         Me.pnlDB.Controls.Add(Me.Label1)
-        Me.pnlDB.Controls.Add(Me.cbxDB_Purge)
+        Me.pnlDB.Controls.Add(Me.cbxDB_Sample)
         Me.pnlDB.Controls.Add(Me.btnDb_Purge)
         Me.pnlDB.Controls.Add(Me.cbxDb_backup)
         Me.pnlDB.Controls.Add(Me.btnDB_Compact)
@@ -93,11 +93,11 @@ Partial Public Class frmDB
         Me.Label1.Size = New System.Drawing.Size(184, 17)
         Me.Label1.Text = "Purge Current Database"
         '
-        'cbxDB_Purge
+        'cbxDB_Sample
         '
-        Me.cbxDB_Purge.Location = New System.Drawing.Point(13, 208)
-        Me.cbxDB_Purge.Size = New System.Drawing.Size(227, 20)
-        Me.cbxDB_Purge.Text = "Create Sample Maintenance Records"
+        Me.cbxDB_Sample.Location = New System.Drawing.Point(13, 208)
+        Me.cbxDB_Sample.Size = New System.Drawing.Size(227, 20)
+        Me.cbxDB_Sample.Text = "Create Sample Maintenance Records"
         '
         'btnDb_Purge
         '

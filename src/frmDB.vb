@@ -37,7 +37,7 @@ Partial Public Class frmDB
                 System.IO.File.Delete(gvCurrentFolder & gvDatabaseName)
             End If
             ' Sample records are added only when Sample is checked.
-            pCreateDB(cbxDB_Purge.Checked, gvDatabaseName)
+            pCreateDB(cbxDB_Sample.Checked, gvDatabaseName)
         Else
             ' Keep checked: the file is reused and only its records are removed.
             Call pDeleteDB()
@@ -76,12 +76,12 @@ Partial Public Class frmDB
     ''' </summary>
     Private Sub cbxDB_Keep_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxDB_Keep.Click
         If cbxDB_Keep.Checked = True Then
-            cbxDB_Purge.Checked = False
+            cbxDB_Sample.Checked = False
         End If
     End Sub
 
-    Private Sub cbxDB_Purge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxDB_Purge.Click
-        If cbxDB_Purge.Checked = True Then
+    Private Sub cbxDB_Sample_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxDB_Sample.Click
+        If cbxDB_Sample.Checked = True Then
             cbxDB_Keep.Checked = False
         End If
     End Sub

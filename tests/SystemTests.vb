@@ -49,12 +49,12 @@ Public Class SystemTests
                    Assert.Equal("0", options.lblDB_Records.Text)
 
                    options.cbxDB_Keep.Checked = False
-                   options.cbxDB_Purge.Checked = False
+                   options.cbxDB_Sample.Checked = False
                    Click(options.btnDb_Purge)
                    Assert.Equal(1L, Count("tCategory"))
                    Assert.Equal("<NA>", Sql("Select iDescription from tType"))
 
-                   options.cbxDB_Purge.Checked = True
+                   options.cbxDB_Sample.Checked = True
                    Click(options.btnDb_Purge)
                    Assert.Equal(CLng(renrevik.gvRateSamples.Length), Count("tRate"))
                    Assert.Equal(0L, Count("tLoan"))
