@@ -1683,12 +1683,11 @@ Module DatabaseText
     End Sub ' gpDbLoanExport
 
     ''' <summary>
-    ''' MyIndex is a record id, not a row index. Every dtLoan row with that iRecordId is removed
-    ''' from the in-memory table only.
+    ''' Every dtLoan row with that iRecordId is removed from the in-memory table only.
     ''' </summary>
-    Public Sub gpRemoveRow(ByVal MyIndex As Integer)
+    Public Sub gpRemoveRow(ByVal MyRecordId As Integer)
         Dim sWhere As String
-        sWhere = "iRecordId=" + CType(MyIndex, String)
+        sWhere = "iRecordId=" + CType(MyRecordId, String)
         Dim foundRows As DataRow()
         foundRows = dtLoan.Select(sWhere)
 
