@@ -1702,8 +1702,8 @@ Module DatabaseText
     ''' <summary>
     ''' Builds a grouped summary into gvReportValues and gvReportGroups. MyCal1 and MyCal2 name SQL
     ''' aggregate functions, applied to the fields chosen by MySer1 and MySer2; MyGrp picks the
-    ''' grouping field. At least one of MyCal1 and MyCal2 must be non-empty, or the statement has no Select
-    ''' part. Any error is shown and returns False.
+    ''' grouping field. At least one of MyCal1 and MyCal2 must be non-empty, or the statement has no
+    ''' Select part. Any error is shown and returns False.
     ''' </summary>
     Public Function gfReport(ByVal MyDate As Int32, ByVal MyDate1 As String, ByVal MyDate2 As String, ByVal MyCal1 As String, _
         ByVal MySer1 As Int32, ByVal MyCal2 As String, ByVal MySer2 As Int32, ByVal MyGrp As Int32) As Boolean
